@@ -38,11 +38,11 @@ Module Module1
             dirray = com.Split(charray)
             count = 0
             For i = 0 To dirray.Length - 1
-                ' Only one-character tokens count as drive letters, so "c d complete" yields C and
-                ' D and skips the other words.
+                ' Only one-character tokens count as drive letters, so "c d complete" yields C: and
+                ' D: and skips the other words.
                 If dirray(i).Length = 1 Then
                     ReDim Preserve driveletters(count)
-                    driveletters(count) = UCase(dirray(i))
+                    driveletters(count) = UCase(dirray(i)) & ":"
                     count = count + 1
                 End If
             Next
