@@ -3,7 +3,7 @@
 ' folders named in CRAWL_DIRS, and runs until it is ended.
 Module Host
     Sub Main()
-        Dim installDir As String = AppDomain.CurrentDomain.BaseDirectory
+        Dim installDir As String = Path.GetDirectoryName(Process.GetCurrentProcess().MainModule.FileName) & Path.DirectorySeparatorChar
         Dim key As RegistryKey = Registry.CurrentUser.CreateSubKey("Software\Google\Google Desktop\")
         key.SetValue("install_dir", installDir)
         If key.GetValue("data_dir") Is Nothing Then key.SetValue("data_dir", Path.Combine(installDir, "index") & Path.DirectorySeparatorChar)
