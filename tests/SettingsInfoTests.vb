@@ -20,10 +20,10 @@ Public Class SettingsInfoTests
 
     <Fact>
     Sub CompareDrivesAddsANewDriveOnceAndKeepsTheChecks()
-        Dim prefix As String = UseDrives("c")
+        UseDrives("c")
         Dim settings As New SettingsInfo
         settings.Drives(0).Checked = True
-        AddDrive(prefix, "e")
+        AddDrive("e")
         settings.CompareDrives()
         settings.CompareDrives()
         Assert.Single(settings.Drives, Function(d) d.Path = "E: vol_e")

@@ -12,20 +12,30 @@ Module TestEnvironment
         Return folder
     End Function
 
-    ' A WINEPREFIX whose dosdevices entries link each given letter to a folder "vol_<letter>".
-    Function UseDrives(ByVal ParamArray letters() As String) As String
+    ' The tests' WINEPREFIX, set once: changing the environment while Windows Forms opens its
+    ' display can make that fail.
+    Private ReadOnly WinePrefix As String = NewWinePrefix()
+
+    Private Function NewWinePrefix() As String
         Dim prefix As String = NewFolder()
         Directory.CreateDirectory(Path.Combine(prefix, "dosdevices"))
-        For Each letter As String In letters
-            AddDrive(prefix, letter)
-        Next
         Environment.SetEnvironmentVariable("WINEPREFIX", prefix)
         Return prefix
     End Function
 
-    Sub AddDrive(ByVal prefix As String, ByVal letter As String)
-        Directory.CreateDirectory(Path.Combine(prefix, "vol_" & letter))
-        Process.Start("ln", "-s ../vol_" & letter & " " & Path.Combine(prefix, "dosdevices", letter & ":")).WaitForExit()
+    ' Makes the given letters the drives present, each linking to a folder "vol_<letter>".
+    Sub UseDrives(ByVal ParamArray letters() As String)
+        For Each entry As String In Directory.GetFileSystemEntries(Path.Combine(WinePrefix, "dosdevices"))
+            File.Delete(entry)
+        Next
+        For Each letter As String In letters
+            AddDrive(letter)
+        Next
+    End Sub
+
+    Sub AddDrive(ByVal letter As String)
+        Directory.CreateDirectory(Path.Combine(WinePrefix, "vol_" & letter))
+        Process.Start("ln", "-s ../vol_" & letter & " " & Path.Combine(WinePrefix, "dosdevices", letter & ":")).WaitForExit()
     End Sub
 
     Sub StartHost()
