@@ -113,16 +113,15 @@ Public Class SettingsInfo
             Dim serializer As _
             New XmlSerializer(GetType(SettingsInfo))
 
-            'Writing the file requires a FileStream.
-            Dim writer As _
+            'Writing the file requires a FileStream; Using closes it, also when writing fails.
+            Using writer As _
             New FileStream(filename, FileMode.Create)
 
-            'Write the settings to the file.
-            serializer.Serialize(writer, Me)
-
-            'Close the writer.
-            writer.Close()
+                'Write the settings to the file.
+                serializer.Serialize(writer, Me)
+            End Using
         Catch ex As Exception
+            MsgBox("There was an error saving the settings.")
         End Try
     End Sub
 
@@ -136,17 +135,15 @@ Public Class SettingsInfo
             Dim serializer As _
             New XmlSerializer(GetType(SettingsInfo))
 
-            'Reading the file requires a FileStream.
-            Dim writer As _
+            'Reading the file requires a FileStream; Using closes it, also when the file is malformed.
+            Using writer As _
             New FileStream(filename, FileMode.Open)
 
-            'Read the settings from the file.
-            Dim result As SettingsInfo = CType(serializer.Deserialize(writer), SettingsInfo)
+                'Read the settings from the file.
+                Dim result As SettingsInfo = CType(serializer.Deserialize(writer), SettingsInfo)
 
-            'Close the reader.
-            writer.Close()
-
-            Return result
+                Return result
+            End Using
         Catch ex As Exception
             Return Nothing
         End Try

@@ -44,7 +44,13 @@ Public Class SettingsInfoTests
     End Sub
 
     <Fact>
-    Sub DeserializeOfAMissingFileGivesNothing()
+    Sub DeserializeOfAMissingOrMalformedFileGivesNothing()
         Assert.Null(SettingsInfo.Deserialize(Path.Combine(NewFolder(), "missing.xml")))
+        ' A malformed file is closed again, so the settings can still be saved to it.
+        Dim file As String = Path.Combine(NewFolder(), "settings.xml")
+        IO.File.WriteAllText(file, "not xml")
+        Assert.Null(SettingsInfo.Deserialize(file))
+        Assert.Equal(0, CountMessages(Sub() Call New SettingsInfo With {.AcceptedWarning = True}.Serialize(file)))
+        Assert.True(SettingsInfo.Deserialize(file).AcceptedWarning)
     End Sub
 End Class
