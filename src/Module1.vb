@@ -210,14 +210,14 @@ Module Module1
         Dim i As Integer
 
         Try
-            ' Only top-level files are removed. The first failure silently stops the remaining
-            ' deletions.
+            ' Only top-level files are removed. The first failure stops the remaining deletions
+            ' and is reported.
             filenames = Directory.GetFiles(indexpath)
             For i = 0 To filenames.Length - 1
                 File.Delete(filenames(i))
             Next
         Catch ex As Exception
-
+            MsgBox("There was an error deleting the index files.")
         End Try
     End Sub
 
