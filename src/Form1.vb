@@ -183,11 +183,19 @@ Public Class Form1
         For i = 0 To files.Length - 1
             Me.lblStatus.Text = "This may take a minute..." & vbCrLf & "Moving file " & i + 1 & " of " & files.Length
             Me.lblStatus.Refresh()
-            System.IO.File.Move(files(i), newdatapath & Path.GetFileName(files(i)))
+            Try
+                System.IO.File.Move(files(i), newdatapath & Path.GetFileName(files(i)))
+            Catch ex As Exception
+                ' Moves the files already moved back, so the index is not left split between folders.
+                For j As Integer = i - 1 To 0 Step -1
+                    System.IO.File.Move(newdatapath & Path.GetFileName(files(j)), files(j))
+                Next
+                Throw
+            End Try
         Next
 
-        ' The registry is changed only after every file has moved; if a move throws, data_dir
-        ' still names the old folder.
+        ' The registry is changed only after every file has moved; if a move throws, the files
+        ' moved so far go back and data_dir still names the old folder.
         SetDataDirectory(newdatapath)  ' modify the registry to point to new directory
 
 

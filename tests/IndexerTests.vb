@@ -39,6 +39,16 @@ Public Class IndexerTests
         Assert.Equal(files, Directory.GetFiles(newDir).Select(AddressOf Path.GetFileName))
         Assert.Equal(newDir, ReadValue(GdsKey, "data_dir"))
         Assert.Equal(newDir, form.txtIndex.Text)
+
+        ' A name that the target folder holds already stops the move, and the files go back.
+        File.WriteAllText(newDir & "second.idx", "")
+        Dim clashDir As String = NewFolder() & Path.DirectorySeparatorChar
+        Dim clash As String = Path.GetFileName(Directory.GetFiles(newDir).Last())
+        File.WriteAllText(clashDir & clash, "")
+        Assert.ThrowsAny(Of IOException)(Sub() form.MoveIndex(newDir, clashDir))
+        Assert.Equal({clash}, Directory.GetFiles(clashDir).Select(AddressOf Path.GetFileName))
+        Assert.Equal(files.Length + 1, Directory.GetFiles(newDir).Length)
+        Assert.Equal(newDir, ReadValue(GdsKey, "data_dir"))
     End Sub
 
     <Fact>
