@@ -259,7 +259,8 @@ Public Class Form1
         SetWelcomeMessage()
     End Sub
 
-    Private Sub listDrives_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles listDrives.SelectedIndexChanged
+    ' The space bar toggles a check without changing the selection, so key releases save the list too.
+    Private Sub listDrives_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles listDrives.SelectedIndexChanged, listDrives.KeyUp
         ' Unchecking the last drive exits here, so the crawl list saved before stays as it was.
         If listDrives.CheckedItems.Count = 0 Then
             Exit Sub

@@ -58,6 +58,10 @@ Public Class IndexerTests
         Assert.Equal("!C:" & vbTab, ReadValue(CrawlerKey, "CRAWL_DIRS"))
         Assert.Equal("*" & vbTab & "|", ReadValue(CrawlerKey, "CQF_FILE"))
         Assert.Equal("", ReadValue(CrawlerKey, "CRAWL_FILE"))
+        ' The space bar checks the selected drive without a change of selection.
+        form.listDrives.SelectedIndex = 1
+        PressSpace(form.listDrives)
+        Assert.Equal("!C:" & vbTab & "!D:" & vbTab, ReadValue(CrawlerKey, "CRAWL_DIRS"))
     End Sub
 
     <Fact>

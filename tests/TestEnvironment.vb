@@ -68,6 +68,13 @@ Module TestEnvironment
         GetType(LinkLabel).GetMethod("OnLinkClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(link, {New LinkLabelLinkClickedEventArgs(Nothing)})
     End Sub
 
+    ' Presses the space bar on a control as a user would, through its KeyPress and KeyUp events.
+    Sub PressSpace(ByVal control As Control)
+        Dim flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        control.GetType().GetMethod("OnKeyPress", flags).Invoke(control, {New KeyPressEventArgs(" "c)})
+        control.GetType().GetMethod("OnKeyUp", flags).Invoke(control, {New KeyEventArgs(Keys.Space)})
+    End Sub
+
     ' Runs a call, closing each message box it shows as a user would; returns how many it showed.
     Function CountMessages(ByVal action As Action) As Integer
         Dim count As Integer = 0
