@@ -85,9 +85,6 @@ Public Class Form1
         Me.lblStatus.Text = "Stopping Google Desktop..."
         Me.lblStatus.Refresh()
 
-        Dim thisThread As System.Threading.Thread
-        thisThread = System.Threading.Thread.CurrentThread
-
         Dim prclist() As Process
         prclist = Process.GetProcesses()
         Dim i As Integer
@@ -114,8 +111,6 @@ Public Class Form1
     End Sub
 
     Sub StartGDS()
-        Dim thisThread As System.Threading.Thread
-        thisThread = System.Threading.Thread.CurrentThread
         Try
             Dim GDR As String
             GDR = GetGoogleDirectoryRegKey(InstallDirKeyName)
@@ -198,10 +193,6 @@ Public Class Form1
         ' moved so far go back and data_dir still names the old folder.
         SetDataDirectory(newdatapath)  ' modify the registry to point to new directory
 
-
-        Dim thisThread As System.Threading.Thread
-        thisThread = System.Threading.Thread.CurrentThread
-
         Me.lblStatus.Text = "Index moved."
         Me.lblStatus.Refresh()
         System.Threading.Thread.Sleep(2000)  '2 second pause to let user read message before restart message written
@@ -242,10 +233,6 @@ Public Class Form1
                 Me.lblStatus.Refresh()
                 System.IO.File.Delete(files(i))
             Next
-
-
-            Dim thisThread As System.Threading.Thread
-            thisThread = System.Threading.Thread.CurrentThread
 
             Me.lblStatus.Text = "Reindex will begin on GDS restart."
             Me.lblStatus.Refresh()

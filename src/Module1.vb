@@ -51,20 +51,17 @@ Module Module1
         End If
 
         If IsGDSRunning() Then
-            Dim thread As System.Threading.Thread = System.Threading.Thread.CurrentThread
             Dim processes() As System.Diagnostics.Process = System.Diagnostics.Process.GetProcesses
             Dim i As Integer
-            Dim processString As String
 
             For i = 0 To processes.Length - 1
                 Try
-                    processString = processes(i).ProcessName
                     ' This matches any process whose name contains GoogleDesktop, so helper
                     ' processes are stopped too. A process that cannot be read or killed is
                     ' skipped.
                     If InStr(processes(i).ProcessName, "GoogleDesktop") > 0 Then
                         processes(i).Kill()
-                        thread.Sleep(500)
+                        System.Threading.Thread.Sleep(500)
                     End If
 
                 Catch ex As Exception
@@ -72,7 +69,7 @@ Module Module1
                 End Try
 
             Next
-            thread.Sleep(1000)
+            System.Threading.Thread.Sleep(1000)
 
         End If
 
