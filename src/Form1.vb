@@ -48,7 +48,7 @@ Public Class Form1
             HKEY = Registry.CurrentUser.OpenSubKey("Software\Google\Google Desktop\", True)
             ' OpenSubKey returns Nothing when the key is absent, so SetValue throws and the
             ' message below is shown.
-            HKEY.SetValue("data_dir", datadir)
+            HKEY.SetValue(DataDirKeyName, datadir)
             HKEY.Close()
         Catch ex As Exception
             MsgBox("There was an error setting the data directory value in the registry.")

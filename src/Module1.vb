@@ -77,7 +77,7 @@ Module Module1
         ResetIndexInfo(formatteddirtext)
 
         ' The index path ends with a separator, or is Nothing if the registry read failed.
-        indexpath = GetGoogleDirectoryRegKey("data_dir")
+        indexpath = GetGoogleDirectoryRegKey(DataDirKeyName)
 
         ' Index files are deleted only after the processes are stopped and before the program is
         ' restarted.
