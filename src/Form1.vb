@@ -44,12 +44,12 @@ Public Class Form1
 
     Sub SetDataDirectory(ByVal datadir As String)
         Try
-            Dim HKEY As RegistryKey
-            HKEY = Registry.CurrentUser.OpenSubKey("Software\Google\Google Desktop\", True)
+            Dim regkey As RegistryKey
+            regkey = Registry.CurrentUser.OpenSubKey("Software\Google\Google Desktop\", True)
             ' OpenSubKey returns Nothing when the key is absent, so SetValue throws and the
             ' message below is shown.
-            HKEY.SetValue(DataDirKeyName, datadir)
-            HKEY.Close()
+            regkey.SetValue(DataDirKeyName, datadir)
+            regkey.Close()
         Catch ex As Exception
             MsgBox("There was an error setting the data directory value in the registry.")
         End Try
@@ -112,11 +112,11 @@ Public Class Form1
 
     Sub StartGDS()
         Try
-            Dim GDR As String
-            GDR = GetGoogleDirectoryRegKey(InstallDirKeyName)
+            Dim gdspath As String
+            gdspath = GetGoogleDirectoryRegKey(InstallDirKeyName)
             ' The install folder value is joined to the file name directly, so it must end with a
             ' separator.
-            Process.Start(GDR + "GoogleDesktop.exe")
+            Process.Start(gdspath + "GoogleDesktop.exe")
         Catch ex As Exception
             MsgBox("Could not start GDS, please try starting it manually")
         End Try

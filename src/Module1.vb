@@ -116,7 +116,7 @@ Module Module1
 
         Dim letters(25) As String
         Dim dnames(letters.Length - 1) As String
-        Dim dnames1() As String
+        Dim foundnames() As String
         Dim fso As New Scripting.FileSystemObject
         Dim i As Integer
         Dim d As Scripting.Drive
@@ -145,15 +145,15 @@ Module Module1
             If dnames(i) = String.Empty Then
             ElseIf dnames(i) = "" Then
             Else
-                ReDim Preserve dnames1(count)
-                dnames1(count) = dnames(i)
+                ReDim Preserve foundnames(count)
+                foundnames(count) = dnames(i)
                 count = count + 1
             End If
         Next
 
 
         ' Returns Nothing when no drive was found.
-        Return dnames1
+        Return foundnames
 
     End Function
 

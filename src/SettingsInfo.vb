@@ -136,11 +136,11 @@ Public Class SettingsInfo
             New XmlSerializer(GetType(SettingsInfo))
 
             'Reading the file requires a FileStream; Using closes it, also when the file is malformed.
-            Using writer As _
+            Using reader As _
             New FileStream(filename, FileMode.Open)
 
                 'Read the settings from the file.
-                Dim result As SettingsInfo = CType(serializer.Deserialize(writer), SettingsInfo)
+                Dim result As SettingsInfo = CType(serializer.Deserialize(reader), SettingsInfo)
 
                 Return result
             End Using
