@@ -32,10 +32,7 @@ Module Module1
         Else
             Dim dirray() As String
             Dim i, count As Integer
-            Dim charray(0) As Char
-
-            charray(0) = " "
-            dirray = com.Split(charray)
+            dirray = com.Split(" "c)
             count = 0
             For i = 0 To dirray.Length - 1
                 ' Only one-character tokens count as drive letters, so "c d complete" yields C: and
@@ -142,9 +139,7 @@ Module Module1
         count = 0
         ' Empty entries are letters for which GetDrive threw.
         For i = 0 To dnames.Length - 1
-            If dnames(i) = String.Empty Then
-            ElseIf dnames(i) = "" Then
-            Else
+            If dnames(i) <> "" Then
                 ReDim Preserve foundnames(count)
                 foundnames(count) = dnames(i)
                 count = count + 1

@@ -32,10 +32,10 @@ Public Class SettingsInfo
                 Drives(X).Path = temp(X)
                 Drives(X).Checked = False
             Next
-            Drives((Drives.Length - 2)).Path = Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory)
-            Drives((Drives.Length - 2)).Checked = False
-            Drives((Drives.Length - 1)).Path = Environment.GetFolderPath(Environment.SpecialFolder.Personal)
-            Drives((Drives.Length - 1)).Checked = False
+            Drives(Drives.Length - 2).Path = Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory)
+            Drives(Drives.Length - 2).Checked = False
+            Drives(Drives.Length - 1).Path = Environment.GetFolderPath(Environment.SpecialFolder.Personal)
+            Drives(Drives.Length - 1).Checked = False
         Catch ex As Exception
             ' Any failure leaves Drives as Nothing, so callers must check it before use.
             Drives = Nothing
@@ -77,8 +77,8 @@ Public Class SettingsInfo
                 ' Grows the array by one while keeping the existing entries and their checked
                 ' state; only unmatched paths are added, so repeat calls add no duplicates.
                 ReDim Preserve Drives(Drives.Length)
-                Drives((Drives.Length - 1)).Path = temp(X)
-                Drives((Drives.Length - 1)).Checked = False
+                Drives(Drives.Length - 1).Path = temp(X)
+                Drives(Drives.Length - 1).Checked = False
             End If
         Next
         ' Sorts drives and folders together by path, using culture-sensitive, case-sensitive
@@ -140,9 +140,7 @@ Public Class SettingsInfo
             New FileStream(filename, FileMode.Open)
 
                 'Read the settings from the file.
-                Dim result As SettingsInfo = CType(serializer.Deserialize(reader), SettingsInfo)
-
-                Return result
+                Return CType(serializer.Deserialize(reader), SettingsInfo)
             End Using
         Catch ex As Exception
             Return Nothing
